@@ -352,6 +352,7 @@ Public Class frmMain
             Call DrawPage(g, nChnIdx)
             PictureBox1.Image = img
         ElseIf nKindNo = 2 Then
+            nPrintMode = 0
             PictureBox1.Height = A4_LONG
             Dim img As Bitmap = New Bitmap(PictureBox1.Width, PictureBox1.Height)
             Dim g As Graphics = Graphics.FromImage(img)
