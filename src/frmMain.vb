@@ -456,12 +456,11 @@ Public Class frmMain
         Else
             g.DrawString("液面変位：《測定対象外》", fnt, Brushes.Black, 2 * fRt, (t4 + 12) * fRt)
         End If
-        ' A negative difference is shown as 0.0. A difference between 6 and 6.1 is shown as 6.1,
-        ' so N1 rounding never prints 6.0 for a value above 6; for example, 6.04 would otherwise
-        ' print 6.0.
+        ' A negative difference is shown as 0.0. A difference between 6 and 6.1 is shown as 6.0,
+        ' as Judgment_A counts it; for example, 16.2 - 10.2 is a little above 6 in Single.
         Dim ad As Single = MyData(nIdx).fAdB(1) - MyData(nIdx).fAdB(0)
         If ad < 0 Then ad = 0
-        If ad > 6 And ad < 6.1F Then ad = 6.1
+        If ad > 6 And ad < 6.1F Then ad = 6
         If (MyData(nIdx).i16UndrLevel <= MyData(nIdx).i16TankSave) Then
             g.DrawString(String.Format("加速度値差： {0:N1}dB", (ad)), fnt, Brushes.Black, xR * fRt, (t4 + 12) * fRt)
         Else
@@ -721,6 +720,7 @@ Public Class frmMain
             If nEpos = -1 Then
                 If sListData(i, 0) >= MyData(nChIdx).sStartTime Then
                     nEpos = i
+                    nSpos = i
                 End If
             Else
                 If sListData(i, 0) > MyData(nChIdx).sEndTime Then
@@ -776,6 +776,7 @@ Public Class frmMain
                     PrintDocument1.Print()
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             End Try
         End If
 
@@ -796,14 +797,16 @@ Public Class frmMain
                     PrintDocument1.Print()
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             End Try
         End If
     End Sub
 
     Private Sub BtnPrintKindAll_Click_1(sender As Object, e As EventArgs) Handles btnPrintKindAll.Click
         nPrintChnIdx = 0
-        ' 32 + nKindNo is &H20 plus the kind on screen. Printing starts at channel 0, and each
-        ' page handler advances nPrintChnIdx until it reaches nChns.
+        ' 32 + nKindNo is &H20 plus the kind on screen. Printing starts at channel 0 (graphs at the
+        ' first channel with level data), and each page handler advances nPrintChnIdx until it
+        ' reaches nChns.
         nPrintMode = 32 + nKindNo
         If ToolStripMenuItem.Checked Then
             '設定から印刷プレビュー表示する場合
@@ -815,8 +818,28 @@ Public Class frmMain
                     PrintDocument1.Print()
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             End Try
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Each pass over the document, the preview's and a print from the preview window alike,
+    ''' starts the sequence that the button set: &amp;H10 at the report of the channel on screen,
+    ''' &amp;H20 at the first channel (for graphs, the first with level data), and a single data
+    ''' list page at the page on screen.
+    ''' </summary>
+    Private Sub PrintDocument1_BeginPrint(sender As Object, e As Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        If (nPrintMode And &HF0) = &H10 Then nPrintMode = 17
+        If (nPrintMode And &HF0) = &H20 Then
+            nPrintChnIdx = 0
+        Else
+            nPrintChnIdx = nChnIdx
+        End If
+        Do While nPrintMode = &H23 AndAlso sListData(1, nPrintChnIdx * 2 + 1).Substring(0, 3).Equals("***")
+            nPrintChnIdx += 1
+        Loop
+        nPrintPageIdx = If(nPrintMode = 2, nPageIdx, 0)
     End Sub
 
     ''' <summary>
@@ -850,9 +873,9 @@ Public Class frmMain
             Call DrawDataList(e.Graphics, nPrintChnIdx, nPrintPageIdx)     'データリスト印刷中
             nPrintPageIdx += 1
             ' Each list page holds 120 rows, so the page count is (n + 119) \ 120; for example,
-            ' 250 rows give 3 pages. Exit Sub skips the reset below so the next PrintPage call
-            ' draws the following page.
-            If nPrintPageIdx < (nDataListCnt + 119) \ 120 Then
+            ' 250 rows give 3 pages. A sequence goes on to the following page, and Exit Sub skips
+            ' the reset below so the next PrintPage call draws it; a single page ends here.
+            If (nPrintMode And &HF0) <> 0 And nPrintPageIdx < (nDataListCnt + 119) \ 120 Then
                 e.HasMorePages = True
                 Exit Sub
             ElseIf (nPrintMode And &HF0) = &H10 Then
@@ -876,8 +899,7 @@ Public Class frmMain
                 e.HasMorePages = False
             End If
 
-            ' Reset after the last page of a list, so the next channel, or a later print or
-            ' preview, starts from page 0.
+            ' Reset after the last page of a list, so the next channel starts from page 0.
             nPrintPageIdx = 0
         ElseIf (nPrintMode And &HF) = 3 Then    'グラフ
             Call DrawGraph(e.Graphics, nPrintChnIdx)
@@ -910,7 +932,7 @@ Public Class frmMain
     End Sub
 
     Private Sub BtnNext_Click(sender As Object, e As EventArgs) Handles btnNext.Click
-        If (nPageIdx + 1) * LIST_LINES < nDataListCnt Then
+        If (nPageIdx + 1) * 120 < nDataListCnt Then
             Dim img As Bitmap = New Bitmap(PictureBox1.Width, PictureBox1.Height)
             Dim g As Graphics = Graphics.FromImage(img)
             nPageIdx += 1

@@ -14,26 +14,28 @@ Public Class FrmMainTests
         Return f
     End Function
 
-    Private Function Loaded() As frmMain
+    Private Function Loaded(Optional file As String = Nothing) As frmMain
         Dim f = Started()
-        f.OpenFileDialog1.FileName = Sample
+        f.OpenFileDialog1.FileName = If(file, Sample)
         Answer(AddressOf Ok)
         f.ToolStripMenuItem2.PerformClick()
         Return f
     End Function
 
-    Private Sub Answer(act As Func(Of Form, Boolean))
+    Private Function Answer(act As Func(Of Form, Boolean)) As Timer
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
                                For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                   If d.Visible AndAlso act(d) Then
+                                   ' Modal dialogs only: the status window of a failed print stays up.
+                                   If d.Visible AndAlso d.Modal AndAlso act(d) Then
                                        t.Stop()
                                        Exit For
                                    End If
                                Next
                            End Sub
         t.Start()
-    End Sub
+        Return t
+    End Function
 
     Private Function Ok(d As Form) As Boolean
         If d.AcceptButton Is Nothing Then Return False
@@ -45,8 +47,14 @@ Public Class FrmMainTests
         Dim n As Integer
         Dim count As Printing.PrintPageEventHandler = Sub(s, e) n += 1
         AddHandler f.PrintDocument1.PrintPage, count
-        Answer(If(act, AddressOf Ok))
+        ' Answers until the click returns, so that an error message ends a failed print too.
+        Dim reply = If(act, AddressOf Ok)
+        Dim t = Answer(Function(d)
+                           reply(d)
+                           Return False
+                       End Function)
         button.PerformClick()
+        t.Stop()
         RemoveHandler f.PrintDocument1.PrintPage, count
         Return n
     End Function
@@ -148,7 +156,8 @@ Public Class FrmMainTests
     <Fact>
     Public Sub ReportJudgesOrMarksOutOfScope()
         Using f = Loaded()
-            ' Channel 1: level and acceleration both within limits.
+            ' Channel 1: level and acceleration both within limits; 16.2 - 10.2 dB is a rise of 6.0.
+            Assert.True(Shows(f, "加速度値差： 6.0dB", 82, 84))
             Assert.True(Shows(f, "異常なし", 82, 108))
             ' Channel 2: no underground water level, acceleration rise of 7 dB.
             f.rdoSelCh2.PerformClick()
@@ -211,10 +220,16 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub PrintThisPagePrintsEveryListPage()
+    Public Sub PrintThisPagePrintsTheListPageOnScreen()
         Using f = Loaded()
+            Dim preview As New Printing.PreviewPrintController
+            f.PrintDocument1.PrintController = preview
             f.rdoDataList.PerformClick()
-            Assert.Equal(2, Pages(f, f.btnPrintThisPage))
+            Assert.Equal(1, Pages(f, f.btnPrintThisPage))
+            Dim first = Pixels(preview.GetPreviewPageInfo()(0).Image)
+            f.btnNext.PerformClick()
+            Assert.Equal(1, Pages(f, f.btnPrintThisPage))
+            Assert.NotEqual(first, Pixels(preview.GetPreviewPageInfo()(0).Image))
         End Using
     End Sub
 
@@ -236,6 +251,21 @@ Public Class FrmMainTests
             f.rdoGraph.PerformClick()
             Assert.Equal(1, Pages(f, f.btnPrintKindAll))
         End Using
+        ' Channels 1 and 3 swap levels: channel 1 has none, and channel 3's window is one row.
+        Dim enc = Text.Encoding.GetEncoding("Shift_JIS")
+        Dim moved = Sample.Replace("sample", "moved")
+        For Each ext In {".1LL", ".2LL", ".3LL"}
+            IO.File.Copy(Sample.Replace(".Rpt", ext), moved.Replace(".Rpt", ext), True)
+        Next
+        IO.File.WriteAllLines(moved, IO.File.ReadAllLines(Sample, enc).Select(Function(l)
+                                                                                  Dim r = l.Split(","c)
+                                                                                  Return String.Join(",", r(0), r(5), r(2), r(3), r(4), r(1), r(6))
+                                                                              End Function), enc)
+        Using f = Loaded(moved)
+            f.rdoSelCh3.PerformClick()
+            f.rdoGraph.PerformClick()
+            Assert.Equal(1, Pages(f, f.btnPrintKindAll))
+        End Using
     End Sub
 
     <Fact>
@@ -244,12 +274,21 @@ Public Class FrmMainTests
             f.ToolStripMenuItem.PerformClick()
             Assert.True(f.ToolStripMenuItem.Checked)
             Dim previewed As Boolean
-            Assert.Equal(1, Pages(f, f.btnPrintThisPage, Function(d)
-                                                            previewed = TypeOf d Is PrintPreviewDialog
-                                                            If previewed Then d.Close()
-                                                            Return previewed
-                                                        End Function))
+            Dim closePreview As Func(Of Form, Boolean) = Function(d)
+                                                             If TypeOf d IsNot PrintPreviewDialog Then Return False
+                                                             previewed = True
+                                                             d.Close()
+                                                             Return True
+                                                         End Function
+            Assert.Equal(1, Pages(f, f.btnPrintThisPage, closePreview))
             Assert.True(previewed)
+            ' A print from the preview window runs the document again, as the preview left it.
+            Assert.Equal(3, Pages(f, f.btnPrintKindAll, closePreview))
+            f.PrintDocument1.PrintController = New Printing.PreviewPrintController
+            Dim n As Integer
+            AddHandler f.PrintDocument1.PrintPage, Sub(s, e) n += 1
+            f.PrintDocument1.Print()
+            Assert.Equal(3, n)
             f.ToolStripMenuItem.PerformClick()
             Assert.False(f.ToolStripMenuItem.Checked)
         End Using
