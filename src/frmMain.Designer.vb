@@ -24,12 +24,12 @@ Partial Class frmMain
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmMain))
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
-        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ファイルFToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.データ読込ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
-        Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripPrintPreView = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.終了XToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.設定ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.印刷プレビューToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ヘルプHToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
         Me.バージョン情報ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -47,7 +47,7 @@ Partial Class frmMain
         Me.rdoDataList = New System.Windows.Forms.RadioButton()
         Me.rdoReport = New System.Windows.Forms.RadioButton()
         Me.btnNext = New System.Windows.Forms.Button()
-        Me.btnForward = New System.Windows.Forms.Button()
+        Me.btnPrevious = New System.Windows.Forms.Button()
         Me.pnlPage = New System.Windows.Forms.Panel()
         Me.pnlDataLists = New System.Windows.Forms.Panel()
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
@@ -64,7 +64,7 @@ Partial Class frmMain
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1, Me.ToolStripPrintPreView, Me.ヘルプHToolStripMenuItem})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ファイルFToolStripMenuItem, Me.設定ToolStripMenuItem, Me.ヘルプHToolStripMenuItem})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Padding = New System.Windows.Forms.Padding(7, 3, 0, 3)
@@ -72,44 +72,44 @@ Partial Class frmMain
         Me.MenuStrip1.TabIndex = 0
         Me.MenuStrip1.Text = "MenuStrip1"
         '
-        'ToolStripMenuItem1
+        'ファイルFToolStripMenuItem
         '
-        Me.ToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem2, Me.ToolStripSeparator1, Me.ToolStripMenuItem3})
-        Me.ToolStripMenuItem1.Font = New System.Drawing.Font("Yu Gothic UI", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
-        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(85, 25)
-        Me.ToolStripMenuItem1.Text = "ファイル(&F)"
+        Me.ファイルFToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.データ読込ToolStripMenuItem, Me.ToolStripSeparator1, Me.終了XToolStripMenuItem})
+        Me.ファイルFToolStripMenuItem.Font = New System.Drawing.Font("Yu Gothic UI", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.ファイルFToolStripMenuItem.Name = "ファイルFToolStripMenuItem"
+        Me.ファイルFToolStripMenuItem.Size = New System.Drawing.Size(85, 25)
+        Me.ファイルFToolStripMenuItem.Text = "ファイル(&F)"
         '
-        'ToolStripMenuItem2
+        'データ読込ToolStripMenuItem
         '
-        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
-        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(147, 26)
-        Me.ToolStripMenuItem2.Text = "データ読込"
+        Me.データ読込ToolStripMenuItem.Name = "データ読込ToolStripMenuItem"
+        Me.データ読込ToolStripMenuItem.Size = New System.Drawing.Size(147, 26)
+        Me.データ読込ToolStripMenuItem.Text = "データ読込"
         '
         'ToolStripSeparator1
         '
         Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
         Me.ToolStripSeparator1.Size = New System.Drawing.Size(144, 6)
         '
-        'ToolStripMenuItem3
+        '終了XToolStripMenuItem
         '
-        Me.ToolStripMenuItem3.Name = "ToolStripMenuItem3"
-        Me.ToolStripMenuItem3.Size = New System.Drawing.Size(147, 26)
-        Me.ToolStripMenuItem3.Text = "終了(&X)"
+        Me.終了XToolStripMenuItem.Name = "終了XToolStripMenuItem"
+        Me.終了XToolStripMenuItem.Size = New System.Drawing.Size(147, 26)
+        Me.終了XToolStripMenuItem.Text = "終了(&X)"
         '
-        'ToolStripPrintPreView
+        '設定ToolStripMenuItem
         '
-        Me.ToolStripPrintPreView.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem})
-        Me.ToolStripPrintPreView.Font = New System.Drawing.Font("Yu Gothic UI", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.ToolStripPrintPreView.Name = "ToolStripPrintPreView"
-        Me.ToolStripPrintPreView.Size = New System.Drawing.Size(54, 25)
-        Me.ToolStripPrintPreView.Text = "設定"
+        Me.設定ToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.印刷プレビューToolStripMenuItem})
+        Me.設定ToolStripMenuItem.Font = New System.Drawing.Font("Yu Gothic UI", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.設定ToolStripMenuItem.Name = "設定ToolStripMenuItem"
+        Me.設定ToolStripMenuItem.Size = New System.Drawing.Size(54, 25)
+        Me.設定ToolStripMenuItem.Text = "設定"
         '
-        'ToolStripMenuItem
+        '印刷プレビューToolStripMenuItem
         '
-        Me.ToolStripMenuItem.Name = "ToolStripMenuItem"
-        Me.ToolStripMenuItem.Size = New System.Drawing.Size(166, 26)
-        Me.ToolStripMenuItem.Text = "印刷プレビュー"
+        Me.印刷プレビューToolStripMenuItem.Name = "印刷プレビューToolStripMenuItem"
+        Me.印刷プレビューToolStripMenuItem.Size = New System.Drawing.Size(166, 26)
+        Me.印刷プレビューToolStripMenuItem.Text = "印刷プレビュー"
         '
         'ヘルプHToolStripMenuItem
         '
@@ -278,15 +278,15 @@ Partial Class frmMain
         Me.btnNext.UseVisualStyleBackColor = True
         Me.btnNext.Visible = False
         '
-        'btnForward
+        'btnPrevious
         '
-        Me.btnForward.Location = New System.Drawing.Point(578, 3)
-        Me.btnForward.Name = "btnForward"
-        Me.btnForward.Size = New System.Drawing.Size(96, 38)
-        Me.btnForward.TabIndex = 14
-        Me.btnForward.Text = "前ページ"
-        Me.btnForward.UseVisualStyleBackColor = True
-        Me.btnForward.Visible = False
+        Me.btnPrevious.Location = New System.Drawing.Point(578, 3)
+        Me.btnPrevious.Name = "btnPrevious"
+        Me.btnPrevious.Size = New System.Drawing.Size(96, 38)
+        Me.btnPrevious.TabIndex = 14
+        Me.btnPrevious.Text = "前ページ"
+        Me.btnPrevious.UseVisualStyleBackColor = True
+        Me.btnPrevious.Visible = False
         '
         'pnlPage
         '
@@ -305,7 +305,7 @@ Partial Class frmMain
         '
         Me.pnlDataLists.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.pnlDataLists.Controls.Add(Me.btnNext)
-        Me.pnlDataLists.Controls.Add(Me.btnForward)
+        Me.pnlDataLists.Controls.Add(Me.btnPrevious)
         Me.pnlDataLists.Location = New System.Drawing.Point(14, 3)
         Me.pnlDataLists.Name = "pnlDataLists"
         Me.pnlDataLists.Size = New System.Drawing.Size(784, 48)
@@ -381,10 +381,10 @@ Partial Class frmMain
     End Sub
 
     Friend WithEvents MenuStrip1 As MenuStrip
-    Friend WithEvents ToolStripMenuItem1 As ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents ファイルFToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents データ読込ToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
-    Friend WithEvents ToolStripMenuItem3 As ToolStripMenuItem
+    Friend WithEvents 終了XToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents OpenFileDialog1 As OpenFileDialog
     Friend WithEvents btnPrintThisPage As Button
     Friend WithEvents PrintDocument1 As Printing.PrintDocument
@@ -401,7 +401,7 @@ Partial Class frmMain
     Friend WithEvents rdoDataList As RadioButton
     Friend WithEvents rdoSelCh4 As RadioButton
     Friend WithEvents btnNext As Button
-    Friend WithEvents btnForward As Button
+    Friend WithEvents btnPrevious As Button
     Friend WithEvents pnlPage As Panel
     Friend WithEvents PictureBox1 As PictureBox
     Friend WithEvents pnlDataLists As Panel
@@ -409,6 +409,6 @@ Partial Class frmMain
     Friend WithEvents pnlItems As Panel
     Friend WithEvents PrintDialog1 As PrintDialog
     Friend WithEvents btnPrintKindAll As Button
-    Friend WithEvents ToolStripPrintPreView As ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents 設定ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents 印刷プレビューToolStripMenuItem As ToolStripMenuItem
 End Class

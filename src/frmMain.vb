@@ -99,11 +99,11 @@ Public Class frmMain
     ''' <summary>
     ''' End stops the process at once, without closing the form normally.
     ''' </summary>
-    Private Sub ToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem3.Click
+    Private Sub 終了XToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 終了XToolStripMenuItem.Click
         End
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem2.Click
+    Private Sub データ読込ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles データ読込ToolStripMenuItem.Click
         OpenFileDialog1.Filter = "LLT-2200βファイル|*.rpt"
         OpenFileDialog1.Title = "ファイル名の選択（最大１０ファイル）"
 
@@ -606,9 +606,9 @@ Public Class frmMain
         ' The page buttons are updated only for screen drawing. Print calls leave them untouched.
         If nPrintMode = 0 Then
             If nBgNo > LIST_LINES Then
-                btnForward.Visible = True
+                btnPrevious.Visible = True
             Else
-                btnForward.Visible = False
+                btnPrevious.Visible = False
             End If
             If nEndNo < nDataListCnt Then
                 btnNext.Visible = True
@@ -754,7 +754,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub BtnPrint1Paget_Click(sender As Object, e As EventArgs) Handles btnPrintThisPage.Click
+    Private Sub BtnPrintThisPage_Click(sender As Object, e As EventArgs) Handles btnPrintThisPage.Click
 
         nPrintChnIdx = nChnIdx
         If nKindNo = 1 Then
@@ -765,8 +765,8 @@ Public Class frmMain
             nPrintMode = 3
         End If
         ' When "印刷プレビュー" is checked, the page goes to the preview dialog instead of the printer.
-        ' The check mark is toggled by hand in ToolStripMenuItem_Click.
-        If ToolStripMenuItem.Checked Then
+        ' The check mark is toggled by hand in 印刷プレビューToolStripMenuItem_Click.
+        If 印刷プレビューToolStripMenuItem.Checked Then
             '設定から印刷プレビュー表示する場合
             PrintPreviewDialog1.ShowDialog()
         Else
@@ -782,12 +782,12 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub BtnPrintAllRpt_Click(sender As Object, e As EventArgs) Handles btnPrintChnAll.Click
+    Private Sub BtnPrintChnAll_Click(sender As Object, e As EventArgs) Handles btnPrintChnAll.Click
         ' 17 is &H11: a report for nPrintChnIdx first. Each "nPrintMode += 1" below then moves the
         ' low nibble on to the list and then the graph, keeping &H10.
         nPrintMode = 17
         nPrintChnIdx = nChnIdx
-        If ToolStripMenuItem.Checked Then
+        If 印刷プレビューToolStripMenuItem.Checked Then
             '設定から印刷プレビュー表示する場合
             PrintPreviewDialog1.ShowDialog()
         Else
@@ -802,13 +802,13 @@ Public Class frmMain
         End If
     End Sub
 
-    Private Sub BtnPrintKindAll_Click_1(sender As Object, e As EventArgs) Handles btnPrintKindAll.Click
+    Private Sub BtnPrintKindAll_Click(sender As Object, e As EventArgs) Handles btnPrintKindAll.Click
         nPrintChnIdx = 0
         ' 32 + nKindNo is &H20 plus the kind on screen. Printing starts at channel 0 (graphs at the
         ' first channel with level data), and each page handler advances nPrintChnIdx until it
         ' reaches nChns.
         nPrintMode = 32 + nKindNo
-        If ToolStripMenuItem.Checked Then
+        If 印刷プレビューToolStripMenuItem.Checked Then
             '設定から印刷プレビュー表示する場合
             PrintPreviewDialog1.ShowDialog()
         Else
@@ -920,7 +920,7 @@ Public Class frmMain
         End If
     End Sub
 
-    Private Sub BtnForward_Click(sender As Object, e As EventArgs) Handles btnForward.Click
+    Private Sub BtnPrevious_Click(sender As Object, e As EventArgs) Handles btnPrevious.Click
         If nPageIdx > 0 Then
             Dim img As Bitmap = New Bitmap(PictureBox1.Width, PictureBox1.Height)
             Dim g As Graphics = Graphics.FromImage(img)
@@ -1015,7 +1015,7 @@ Public Class frmMain
                         "バージョン:" & sVerNo, MsgBoxStyle.OkOnly, "バージョン表示")
     End Sub
 
-    Private Sub ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem.Click
+    Private Sub 印刷プレビューToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 印刷プレビューToolStripMenuItem.Click
         If sender.Checked Then
             sender.Checked = False
         Else

@@ -18,7 +18,7 @@ Public Class FrmMainTests
         Dim f = Started()
         f.OpenFileDialog1.FileName = If(file, Sample)
         Answer(AddressOf Ok)
-        f.ToolStripMenuItem2.PerformClick()
+        f.データ読込ToolStripMenuItem.PerformClick()
         Return f
     End Function
 
@@ -119,7 +119,7 @@ Public Class FrmMainTests
                        d.CancelButton.PerformClick()
                        Return True
                    End Function)
-            f.ToolStripMenuItem2.PerformClick()
+            f.データ読込ToolStripMenuItem.PerformClick()
             Assert.Same(shown, f.PictureBox1.Image)
             Assert.Equal("LLT-2200β結果印刷ソフト  [sample.Rpt]", f.Text)
         End Using
@@ -198,9 +198,9 @@ Public Class FrmMainTests
             Assert.True(f.pnlDataLists.Visible)
             Assert.Equal("全データリスト印刷", f.btnPrintKindAll.Text)
             Assert.True(f.btnNext.Visible)
-            Assert.False(f.btnForward.Visible)
+            Assert.False(f.btnPrevious.Visible)
             f.btnNext.PerformClick()
-            Assert.True(f.btnForward.Visible)
+            Assert.True(f.btnPrevious.Visible)
             Assert.False(f.btnNext.Visible)
             f.rdoSelCh2.PerformClick()
             Assert.True(f.btnNext.Visible)
@@ -271,8 +271,8 @@ Public Class FrmMainTests
     <Fact>
     Public Sub PreviewSettingSendsPrintsToThePreview()
         Using f = Loaded()
-            f.ToolStripMenuItem.PerformClick()
-            Assert.True(f.ToolStripMenuItem.Checked)
+            f.印刷プレビューToolStripMenuItem.PerformClick()
+            Assert.True(f.印刷プレビューToolStripMenuItem.Checked)
             Dim previewed As Boolean
             Dim closePreview As Func(Of Form, Boolean) = Function(d)
                                                              If TypeOf d IsNot PrintPreviewDialog Then Return False
@@ -289,8 +289,8 @@ Public Class FrmMainTests
             AddHandler f.PrintDocument1.PrintPage, Sub(s, e) n += 1
             f.PrintDocument1.Print()
             Assert.Equal(3, n)
-            f.ToolStripMenuItem.PerformClick()
-            Assert.False(f.ToolStripMenuItem.Checked)
+            f.印刷プレビューToolStripMenuItem.PerformClick()
+            Assert.False(f.印刷プレビューToolStripMenuItem.Checked)
         End Using
     End Sub
 
@@ -323,7 +323,7 @@ Module ExitChild
     Sub Main()
         Dim f As New frmMain
         f.Show()
-        f.ToolStripMenuItem3.PerformClick()
+        f.終了XToolStripMenuItem.PerformClick()
         Environment.Exit(1)
     End Sub
 End Module
