@@ -528,7 +528,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub DrawDataList(g As Graphics, nChnIdx As Integer, nPgIdx As Integer)
+    Private Sub DrawDataList(g As Graphics, nChIdx As Integer, nPgIdx As Integer)
         Dim fnt As New Font("ＭＳ 明朝", TITLE_H)
         Dim i As Integer
         Dim nLn As Integer
@@ -540,10 +540,10 @@ Public Class frmMain
         g.TranslateTransform(20 * fRt, 20 * fRt)
         ' The same page count as in PrintPage; for example, 130 rows give [n/2].
         g.DrawString("LLT-2200β　地下タンク液相部リークテストデータリスト  (" & sListData(1, 0).Substring(0, 10) & ")  [" & nPgIdx + 1 & "/" & (nDataListCnt + 119) \ 120 & "]", fnt, Brushes.Black, 0, 0)
-        If MyData(nChnIdx).i8TankNOFlg = 0 Then
-            g.DrawString("   CH" & MyData(nChnIdx).i8Chn, fnt, Brushes.Black, 60 * fRt, 6 * fRt)
+        If MyData(nChIdx).i8TankNOFlg = 0 Then
+            g.DrawString("   CH" & MyData(nChIdx).i8Chn, fnt, Brushes.Black, 60 * fRt, 6 * fRt)
         Else
-            g.DrawString("タンクNO." & MyData(nChnIdx).i16TankNO, fnt, Brushes.Black, 60 * fRt, 6 * fRt)
+            g.DrawString("タンクNO." & MyData(nChIdx).i16TankNO, fnt, Brushes.Black, 60 * fRt, 6 * fRt)
         End If
 
         'データ印字
@@ -563,9 +563,9 @@ Public Class frmMain
                 row = 12 * fRt  '2行目までは項目名
                 g.DrawString(sListData(0, 0), fnt, Brushes.Black, col + 2 * fRt, row + 2 * fRt)
                 col += TIME_W * fRt
-                g.DrawString(sListData(0, nChnIdx * 2 + 1).Substring(3), fnt, Brushes.Black, col + 6 * fRt, row + 2 * fRt)
+                g.DrawString(sListData(0, nChIdx * 2 + 1).Substring(3), fnt, Brushes.Black, col + 6 * fRt, row + 2 * fRt)
                 col += DATA_W * fRt
-                g.DrawString(sListData(0, nChnIdx * 2 + 2).Substring(3), fnt, Brushes.Black, col + 2 * fRt, row + 2 * fRt)
+                g.DrawString(sListData(0, nChIdx * 2 + 2).Substring(3), fnt, Brushes.Black, col + 2 * fRt, row + 2 * fRt)
                 col += DATA_W * fRt
                 row = 20 * fRt 'その下からデータ
             End If
@@ -575,14 +575,14 @@ Public Class frmMain
             g.DrawString(sListData(i, 0).Substring(11), fnt, Brushes.Black, col + fRt, row)
             col += TIME_W * fRt
             ' Rows outside this channel's start–end window print dashes instead of values.
-            If sListData(i, 0) < MyData(nChnIdx).sStartTime Or sListData(i, 0) > MyData(nChnIdx).sEndTime Then
+            If sListData(i, 0) < MyData(nChIdx).sStartTime Or sListData(i, 0) > MyData(nChIdx).sEndTime Then
                 g.DrawString("  ---", fnt, Brushes.Black, col + fRt, row)
                 col += DATA_W * fRt
                 g.DrawString(" ---", fnt, Brushes.Black, col + 2 * fRt, row)
             Else
-                g.DrawString(sListData(i, nChnIdx * 2 + 1), fnt, Brushes.Black, col + fRt, row)
+                g.DrawString(sListData(i, nChIdx * 2 + 1), fnt, Brushes.Black, col + fRt, row)
                 col += DATA_W * fRt
-                g.DrawString(sListData(i, nChnIdx * 2 + 2), fnt, Brushes.Black, col + 2 * fRt, row)
+                g.DrawString(sListData(i, nChIdx * 2 + 2), fnt, Brushes.Black, col + 2 * fRt, row)
             End If
             col = CInt(nLn * 55 * fRt)
             g.DrawLine(Pens.Black, col, row - fRt - 1, col + w0, row - fRt - 1)
@@ -712,34 +712,34 @@ Public Class frmMain
             g.DrawLine(pn_S, xt, y, xb, y)
         Next
 
-        ' nEpos becomes the first row at or after the start time, and nSpos the last row not after
+        ' nSpos becomes the first row at or after the start time, and nEpos the last row not after
         ' the end time.
-        Dim nEpos As Integer = -1
-        Dim nSpos As Integer
+        Dim nSpos As Integer = -1
+        Dim nEpos As Integer
         For i = 1 To nDataListCnt
-            If nEpos = -1 Then
+            If nSpos = -1 Then
                 If sListData(i, 0) >= MyData(nChIdx).sStartTime Then
-                    nEpos = i
                     nSpos = i
+                    nEpos = i
                 End If
             Else
                 If sListData(i, 0) > MyData(nChIdx).sEndTime Then
                     Exit For
                 End If
-                nSpos = i
+                nEpos = i
             End If
         Next
         ' Caps the plot at 180 rows, the length of the longest time axis.
-        If nSpos - nEpos > 179 Then nSpos = nEpos + 179
+        If nEpos - nSpos > 179 Then nEpos = nSpos + 179
 
         ' Two points per row draw a step line: the level is held flat for one row, then jumps.
-        ReDim pnt((nSpos - nEpos) * 2 + 1)
+        ReDim pnt((nEpos - nSpos) * 2 + 1)
         ' Drawing units per mm of level: the 80 mm box spans 0.2 mm, so scl is about 80 × 3.938 /
         ' 0.2 ≈ 1575. Values are clamped to ±0.1 so the line stays inside the box, with zero at
         ' its centre.
         scl = (xb - xt) / 0.2
 
-        For i = nEpos To nSpos
+        For i = nSpos To nEpos
             fData = CSng(sListData(i, nChIdx * 2 + 1))
             If fData > 0.1 Then
                 fData = 0.1
@@ -747,8 +747,8 @@ Public Class frmMain
                 fData = -0.1
             End If
             x = (fData * scl) + ((xt + xb) / 2)
-            pnt((i - nEpos) * 2) = New Point(x, (yt + (((i - nEpos) * (yb - yt)) / 60 / nListMode)))
-            pnt((i - nEpos) * 2 + 1) = New Point(x, (yt + (((i - nEpos + 1) * (yb - yt)) / 60 / nListMode)))
+            pnt((i - nSpos) * 2) = New Point(x, (yt + (((i - nSpos) * (yb - yt)) / 60 / nListMode)))
+            pnt((i - nSpos) * 2 + 1) = New Point(x, (yt + (((i - nSpos + 1) * (yb - yt)) / 60 / nListMode)))
         Next
         g.DrawLines(Pens.Black, pnt)
 
