@@ -20,7 +20,7 @@ Public Class frmMain
     ''' bitmaps use the same scale: 827 × 1169 is A4 (210 × 297 mm) at 100 units per inch. Every
     ''' layout value is written in mm and multiplied by fRt.
     ''' </summary>
-    Private Const fRt As Single = 3.9380953311920166  'mm/Pixel 設定（96dpi(3.78)   120dpi(2.34)   300dpi(0.95)）
+    Private Const fRt As Single = 3.9380953F  'mm/Pixel 設定（96dpi(3.78)   120dpi(2.34)   300dpi(0.95)）
     Private Const SUR_LEAK As Single = 0.02 '漏洩判定基準（１５分間0.02mm）
     Private Const LIST_LINES = 40   'データリストの最大１頁内行数
 
@@ -195,9 +195,8 @@ Public Class frmMain
                 r = lines(7).Split(",")
                 MyData(nChns).i8SurConf = CByte(r(0))
                 MyData(nChns).i8UseFlag = CByte(r(1))
-                r(0) = IO.Path.GetExtension(sFnameLl)
                 ' For an extension such as ".3LL", the character at index 1 is the channel digit.
-                MyData(nChns).i8Chn = CByte(r(0).Substring(1, 1))
+                MyData(nChns).i8Chn = CByte(IO.Path.GetExtension(sFnameLl).Substring(1, 1))
                 nChns += 1
             End If
         Next
@@ -340,7 +339,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Function DisplayScreen()
+    Private Sub DisplayScreen()
 
         PictureBox1.Width = A4_SHORT
         If nKindNo = 1 Then
@@ -366,7 +365,7 @@ Public Class frmMain
             PictureBox1.Image = img
         End If
 
-    End Function
+    End Sub
 
     Private Sub DrawPage(g As Graphics, nIdx As Integer)
         Dim fnt As New Font("ＭＳ 明朝", TITLE_H)
@@ -462,7 +461,7 @@ Public Class frmMain
         If ad < 0 Then ad = 0
         If ad > 6 And ad < 6.1F Then ad = 6
         If (MyData(nIdx).i16UndrLevel <= MyData(nIdx).i16TankSave) Then
-            g.DrawString(String.Format("加速度値差： {0:N1}dB", (ad)), fnt, Brushes.Black, xR * fRt, (t4 + 12) * fRt)
+            g.DrawString(String.Format("加速度値差： {0:N1}dB", ad), fnt, Brushes.Black, xR * fRt, (t4 + 12) * fRt)
         Else
             g.DrawString("加速度値差：《測定対象外》", fnt, Brushes.Black, xR * fRt, (t4 + 12) * fRt)
         End If
@@ -511,18 +510,18 @@ Public Class frmMain
         Dim t7 As Integer = 124
         If MyData(nIdx).i16UndrLevel > 0 Then
             If CBool(MyData(nIdx).i8SurConf) Then
-                g.DrawString("　常温で蒸気圧の高い液種のため、減圧後に液面安定確認を実施", fnt, Brushes.Black, 2 * fRt, (t7) * fRt)
+                g.DrawString("　常温で蒸気圧の高い液種のため、減圧後に液面安定確認を実施", fnt, Brushes.Black, 2 * fRt, t7 * fRt)
                 t7 += 8
             End If
         Else
             If MyData(nIdx).i8UseFlag > 1 Then
-                g.DrawString("　液相部液面変位測定不可。", fnt, Brushes.Black, 2 * fRt, (t7) * fRt)
+                g.DrawString("　液相部液面変位測定不可。", fnt, Brushes.Black, 2 * fRt, t7 * fRt)
                 t7 += 8
             End If
         End If
         If MyData(nIdx).i16UndrLevel > MyData(nIdx).i16TankSave Then
             If MyData(nIdx).i8UseFlag > 1 Then
-                g.DrawString("　加速度測定不可。", fnt, Brushes.Black, 2 * fRt, (t7) * fRt)
+                g.DrawString("　加速度測定不可。", fnt, Brushes.Black, 2 * fRt, t7 * fRt)
             End If
         End If
 
@@ -547,7 +546,7 @@ Public Class frmMain
         End If
 
         'データ印字
-        Dim w0 As Integer = (14 + 18 + 18) * fRt    'データ列（時間、ch1、ch2）の幅
+        Dim w0 As Integer = (TIME_W + DATA_W + DATA_W) * fRt    'データ列（時間、ch1、ch2）の幅
         ' Page 0 covers rows 1 to 120, page 1 covers rows 121 to 240, and so on. Each page is
         ' three columns of LIST_LINES rows, 55 mm apart (a 50 mm table plus a 5 mm gap).
         nBgNo = nPgIdx * 120 + 1
@@ -678,9 +677,9 @@ Public Class frmMain
         For i = 0 To 4
             y = (0 - i) * (xb - xt) / 4
             If i < 2 Then
-                g.DrawString((((i * 0.05) - 0.1).ToString("0.000")), fnt, Brushes.Black, 0, y)
+                g.DrawString((i * 0.05 - 0.1).ToString("0.000"), fnt, Brushes.Black, 0, y)
             Else
-                g.DrawString((((i * 0.05) - 0.1).ToString("0.000")), fnt, Brushes.Black, 2 * fRt, y)
+                g.DrawString((i * 0.05 - 0.1).ToString("0.000"), fnt, Brushes.Black, 2 * fRt, y)
             End If
         Next
         g.DrawString("[ｍｍ]", fnt, Brushes.Black, fRt, y - (5 * fRt))
@@ -783,9 +782,9 @@ Public Class frmMain
     End Sub
 
     Private Sub BtnPrintChnAll_Click(sender As Object, e As EventArgs) Handles btnPrintChnAll.Click
-        ' 17 is &H11: a report for nPrintChnIdx first. Each "nPrintMode += 1" below then moves the
+        ' &H11 is a report for nPrintChnIdx first. Each "nPrintMode += 1" below then moves the
         ' low nibble on to the list and then the graph, keeping &H10.
-        nPrintMode = 17
+        nPrintMode = &H11
         nPrintChnIdx = nChnIdx
         If 印刷プレビューToolStripMenuItem.Checked Then
             '設定から印刷プレビュー表示する場合
@@ -804,10 +803,10 @@ Public Class frmMain
 
     Private Sub BtnPrintKindAll_Click(sender As Object, e As EventArgs) Handles btnPrintKindAll.Click
         nPrintChnIdx = 0
-        ' 32 + nKindNo is &H20 plus the kind on screen. Printing starts at channel 0 (graphs at the
+        ' &H20 plus the kind on screen. Printing starts at channel 0 (graphs at the
         ' first channel with level data), and each page handler advances nPrintChnIdx until it
         ' reaches nChns.
-        nPrintMode = 32 + nKindNo
+        nPrintMode = &H20 + nKindNo
         If 印刷プレビューToolStripMenuItem.Checked Then
             '設定から印刷プレビュー表示する場合
             PrintPreviewDialog1.ShowDialog()
@@ -830,7 +829,7 @@ Public Class frmMain
     ''' list page at the page on screen.
     ''' </summary>
     Private Sub PrintDocument1_BeginPrint(sender As Object, e As Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
-        If (nPrintMode And &HF0) = &H10 Then nPrintMode = 17
+        If (nPrintMode And &HF0) = &H10 Then nPrintMode = &H11
         If (nPrintMode And &HF0) = &H20 Then
             nPrintChnIdx = 0
         Else
@@ -1010,8 +1009,8 @@ Public Class frmMain
     End Function
 
     Private Sub バージョン情報ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles バージョン情報ToolStripMenuItem.Click
-        Dim ver As AssemblyName = System.Reflection.Assembly.GetExecutingAssembly().GetName()
-        MsgBox("ソフトウェア名：" & ver.Name.ToString() & vbNewLine &
+        Dim ver As AssemblyName = Assembly.GetExecutingAssembly().GetName()
+        MsgBox("ソフトウェア名：" & ver.Name & vbNewLine &
                         "バージョン:" & sVerNo, MsgBoxStyle.OkOnly, "バージョン表示")
     End Sub
 

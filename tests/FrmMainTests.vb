@@ -5,7 +5,7 @@ Imports System.Reflection
 ''' timer started before the click; pages are counted by a handler on PrintDocument1.
 ''' </summary>
 Public Class FrmMainTests
-    Private Const fRt As Single = 3.9380953311920166
+    Private Const fRt As Single = 3.9380953F
     Private ReadOnly Sample As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "sample.Rpt")
 
     Private Function Started() As frmMain
