@@ -948,23 +948,23 @@ Public Class frmMain
     Private Function SetMonTime(ByVal nCap As Long) As Integer
         Dim nTm As Integer
         If (nCap >= 0 And nCap <= 3000) Then
-            nTm = nSurTimeDef(0)   '5];
+            nTm = nSurTimeDef(0)   '5
         ElseIf (nCap > 3000 And nCap <= 5000) Then
-            nTm = nSurTimeDef(1)   '10];
+            nTm = nSurTimeDef(1)   '10
         ElseIf (nCap > 5000 And nCap <= 10000) Then
-            nTm = nSurTimeDef(2)   '10];
+            nTm = nSurTimeDef(2)   '10
         ElseIf (nCap > 10000 And nCap <= 20000) Then
-            nTm = nSurTimeDef(3)   '20];
+            nTm = nSurTimeDef(3)   '20
         ElseIf (nCap > 20000 And nCap <= 30000) Then
-            nTm = nSurTimeDef(4)   '20];
+            nTm = nSurTimeDef(4)   '20
         ElseIf (nCap > 30000 And nCap <= 50000) Then
-            nTm = nSurTimeDef(5)   '20];
+            nTm = nSurTimeDef(5)   '20
         ElseIf (nCap > 50000 And nCap <= 70000) Then
-            nTm = nSurTimeDef(6)   '20];
+            nTm = nSurTimeDef(6)   '20
         ElseIf (nCap >= 70000 And nCap <= 120000) Then
-            nTm = nSurTimeDef(7)   '20];
+            nTm = nSurTimeDef(7)   '20
         ElseIf (nCap >= 120000 And nCap <= 150000) Then
-            nTm = nSurTimeDef(8)   '20];
+            nTm = nSurTimeDef(8)   '20
         Else
             nTm = 0
         End If
