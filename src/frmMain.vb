@@ -755,7 +755,6 @@ Public Class frmMain
 
     Private Sub BtnPrintThisPage_Click(sender As Object, e As EventArgs) Handles btnPrintThisPage.Click
 
-        nPrintChnIdx = nChnIdx
         If nKindNo = 1 Then
             nPrintMode = 1
         ElseIf nKindNo = 2 Then
@@ -782,10 +781,9 @@ Public Class frmMain
     End Sub
 
     Private Sub BtnPrintChnAll_Click(sender As Object, e As EventArgs) Handles btnPrintChnAll.Click
-        ' &H11 is a report for nPrintChnIdx first. Each "nPrintMode += 1" below then moves the
-        ' low nibble on to the list and then the graph, keeping &H10.
+        ' &H11 is a report for the channel on screen first. Each "nPrintMode += 1" in PrintPage
+        ' then moves the low nibble on to the list and then the graph, keeping &H10.
         nPrintMode = &H11
-        nPrintChnIdx = nChnIdx
         If 印刷プレビューToolStripMenuItem.Checked Then
             '設定から印刷プレビュー表示する場合
             PrintPreviewDialog1.ShowDialog()
@@ -802,8 +800,7 @@ Public Class frmMain
     End Sub
 
     Private Sub BtnPrintKindAll_Click(sender As Object, e As EventArgs) Handles btnPrintKindAll.Click
-        nPrintChnIdx = 0
-        ' &H20 plus the kind on screen. Printing starts at channel 0 (graphs at the
+        ' &H20 plus the kind on screen. BeginPrint starts at channel 0 (graphs at the
         ' first channel with level data), and each page handler advances nPrintChnIdx until it
         ' reaches nChns.
         nPrintMode = &H20 + nKindNo
